@@ -54,7 +54,7 @@ Public Class MainForm
         If OnlyOneInstance.AlreadyRunning(badproc) Then
             If (Command() = "/hide") Then
                 MessageBox.Show("Another instance of the Exponential Volume Control is already running.", "Already Running", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                Close()
+                End
             Else
                 ' Without /hide, the running instance is ended and awaited so that its hotkeys are
                 ' released before LoadHotkeys registers the same ones here.
