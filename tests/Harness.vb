@@ -20,7 +20,8 @@ Public Class Harness
     End Property
 
     ''' <summary>
-    ''' Starts the form; when waitShown is False the caller answers what Load shows first.
+    ''' Starts the form, with the pointer resting on it as a user's would; when waitShown is False
+    ''' the caller answers what Load shows first.
     ''' </summary>
     Public Sub New(Optional waitShown As Boolean = True)
         Dim made As New ManualResetEventSlim()
@@ -33,7 +34,9 @@ Public Class Harness
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         made.Wait()
-        If waitShown Then Assert.True(Shown.Wait(20000), "the window did not show")
+        If Not waitShown Then Return
+        Assert.True(Shown.Wait(20000), "the window did not show")
+        Xdotool("search --onlyvisible --name ""^Exponential Volume$"" mousemove --window %1 200 100")
     End Sub
 
     Public Function Run(Of T)(work As Func(Of T)) As T

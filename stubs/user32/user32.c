@@ -68,8 +68,14 @@ static void *wait_for_keys(void *unused) {
             XNextEvent(display, &ev);
             if (ev.type != KeyPress) continue;
             unsigned int mask = ev.xkey.state & (ShiftMask | ControlMask | Mod1Mask);
-            for (int i = 0; i < count; i++)
-                if (hotkeys[i].code == ev.xkey.keycode && hotkeys[i].mask == mask) post_hotkey(&hotkeys[i]);
+            for (int i = 0; i < count; i++) {
+                if (hotkeys[i].code != ev.xkey.keycode || hotkeys[i].mask != mask) continue;
+                post_hotkey(&hotkeys[i]);
+                /* The press grabbed the whole keyboard: let the releases that follow reach the
+                 * focused window, as on Windows, so that it sees its modifiers let go. */
+                XUngrabKeyboard(display, CurrentTime);
+                XFlush(display);
+            }
         }
         pthread_mutex_unlock(&lock);
         poll(&fd, 1, 100);
