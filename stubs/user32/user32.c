@@ -70,11 +70,10 @@ static void *wait_for_keys(void *unused) {
             unsigned int mask = ev.xkey.state & (ShiftMask | ControlMask | Mod1Mask);
             for (int i = 0; i < count; i++) {
                 if (hotkeys[i].code != ev.xkey.keycode || hotkeys[i].mask != mask) continue;
-                post_hotkey(&hotkeys[i]);
                 /* The press grabbed the whole keyboard: let the releases that follow reach the
                  * focused window, as on Windows, so that it sees its modifiers let go. */
                 XUngrabKeyboard(display, CurrentTime);
-                XFlush(display);
+                post_hotkey(&hotkeys[i]);
             }
         }
         pthread_mutex_unlock(&lock);
