@@ -218,6 +218,14 @@ Public Class MainForm
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         ' Each combo's text must be a name from its enum, or Parse throws.
+        ' Text typed into a box may name none, so all six are tried first, and on a failure the
+        ' hotkeys stay as they were.
+        Dim key As System.Windows.Forms.Keys, mods As KeysMods
+        If Not ([Enum].TryParse(ComboBox1.Text, key) AndAlso [Enum].TryParse(ComboBox2.Text, key) AndAlso [Enum].TryParse(ComboBox6.Text, key) AndAlso
+                [Enum].TryParse(ComboBox3.Text, mods) AndAlso [Enum].TryParse(ComboBox4.Text, mods) AndAlso [Enum].TryParse(ComboBox5.Text, mods)) Then
+            MsgBox("Error registering hotkeys. Maybe the key is invalid, or another program is already using that key.")
+            Return
+        End If
         volUpKey = System.Enum.Parse(GetType(System.Windows.Forms.Keys), ComboBox1.Text)
         volUpKey = volUpKey Or CInt(System.Enum.Parse(GetType(KeysMods), ComboBox3.Text))
         volDownKey = System.Enum.Parse(GetType(System.Windows.Forms.Keys), ComboBox2.Text)

@@ -52,7 +52,7 @@ Public Class HotKeyTests
     End Sub
 
     <Fact>
-    Public Sub SaveAndApply_ShowsAnErrorForAKeyTakenTwice()
+    Public Sub SaveAndApply_ShowsAnErrorForAKeyTakenTwiceOrNamedByNoKey()
         Harness.Seed()
         Using h As New Harness()
             h.Post(Sub()
@@ -60,7 +60,14 @@ Public Class HotKeyTests
                        h.Form.Button2.PerformClick()
                    End Sub)
             Assert.True(Harness.Answer("^ExponentialVolume$", "Return"), "no error shown")
+            h.Post(Sub()
+                       h.Form.ComboBox2.Text = "VolumeDown"
+                       h.Form.ComboBox1.Text = "Volume Up"
+                       h.Form.Button2.PerformClick()
+                   End Sub)
+            Assert.True(Harness.Answer("^ExponentialVolume$", "Return"), "no error shown for text that names no key")
         End Using
+        Assert.Equal("175 175", GetSetting(Harness.App, "settings", "volumeup") & " " & GetSetting(Harness.App, "settings", "volumedown"))
     End Sub
 
 End Class
