@@ -58,9 +58,8 @@ Public Class MainForm
             Else
                 ' Without /hide, the running instance is ended and awaited so that its hotkeys are
                 ' released before LoadHotkeys registers the same ones here.
-                Dim p As Process = badproc
-                p.Kill()
-                p.WaitForExit(Integer.MaxValue)
+                badproc.Kill()
+                badproc.WaitForExit(Integer.MaxValue)
             End If
         End If
 
@@ -103,9 +102,9 @@ Public Class MainForm
 
     Private Sub MainForm_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
-        Dim result As Boolean = mhk.UnRegister()
-        result = mhk2.UnRegister()
-        result = mhk3.UnRegister()
+        mhk.UnRegister()
+        mhk2.UnRegister()
+        mhk3.UnRegister()
 
         SaveSettings()
     End Sub
@@ -147,7 +146,7 @@ Public Class MainForm
 
     Sub UpdateLabels()
         EasingTrackbar.Value = CInt(nEasing * 100)
-        StepSizeTrackbar.Value = CInt(nStepSize)
+        StepSizeTrackbar.Value = nStepSize
         lblEasing.Text = nEasing.ToString("#0.00")
         lblStepSize.Text = nStepSize.ToString("#0")
         ' The escaped percent sign is literal, so the value is not multiplied by 100.
@@ -169,15 +168,15 @@ Public Class MainForm
         Dim result As Boolean
         ' The old registrations are released first so the same ids can be registered again.
         If mhk IsNot Nothing Then
-            result = mhk.UnRegister()
+            mhk.UnRegister()
             mhk = Nothing
         End If
         If mhk2 IsNot Nothing Then
-            result = mhk2.UnRegister()
+            mhk2.UnRegister()
             mhk2 = Nothing
         End If
         If mhk3 IsNot Nothing Then
-            result = mhk3.UnRegister()
+            mhk3.UnRegister()
             mhk3 = Nothing
         End If
 
