@@ -81,11 +81,10 @@ Public Class MainForm
         nStepSize = Math.Min(nStepSize, 50)
         nStepSize = Math.Max(nStepSize, 1)
 
-        ' Each key is stored as a Keys code Or-ed with modifier bits. The defaults 175, 174 and
-        ' 173 are Keys.VolumeUp, Keys.VolumeDown and Keys.VolumeMute with no modifier.
-        volUpKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumeup", CStr(175)))
-        volDownKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumedown", CStr(174)))
-        volMuteKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumemute", CStr(173)))
+        ' Each key is stored as a Keys code Or-ed with modifier bits. The defaults have no modifier.
+        volUpKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumeup", CStr(Keys.VolumeUp)))
+        volDownKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumedown", CStr(Keys.VolumeDown)))
+        volMuteKey = CInt(GetSetting("Exponential Volume Control", "settings", "volumemute", CStr(Keys.VolumeMute)))
 
         LoadHotkeys()
         UpdateLabels()
@@ -152,14 +151,14 @@ Public Class MainForm
         ' The escaped percent sign is literal, so the value is not multiplied by 100.
         lblVolume.Text = SoundVolume.GetVolume().ToString("#0.000000\%")
 
-        ' Masking with &H70000 splits the key from its modifiers. For example, Ctrl+Shift+F1 is
-        ' &H30000 Or 112, which shows F1 with Ctrl_Shift.
-        ComboBox1.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volUpKey And Not &H70000)
-        ComboBox2.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volDownKey And Not &H70000)
-        ComboBox3.Text = [Enum].GetName(GetType(KeysMods), volUpKey And &H70000)
-        ComboBox4.Text = [Enum].GetName(GetType(KeysMods), volDownKey And &H70000)
-        ComboBox5.Text = [Enum].GetName(GetType(KeysMods), volMuteKey And &H70000)
-        ComboBox6.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volMuteKey And Not &H70000)
+        ' Masking with KeysMods.Ctrl_Shift_Alt splits the key from its modifiers. For example,
+        ' Ctrl+Shift+F1 is &H30000 Or 112, which shows F1 with Ctrl_Shift.
+        ComboBox1.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volUpKey And Not KeysMods.Ctrl_Shift_Alt)
+        ComboBox2.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volDownKey And Not KeysMods.Ctrl_Shift_Alt)
+        ComboBox3.Text = [Enum].GetName(GetType(KeysMods), volUpKey And KeysMods.Ctrl_Shift_Alt)
+        ComboBox4.Text = [Enum].GetName(GetType(KeysMods), volDownKey And KeysMods.Ctrl_Shift_Alt)
+        ComboBox5.Text = [Enum].GetName(GetType(KeysMods), volMuteKey And KeysMods.Ctrl_Shift_Alt)
+        ComboBox6.Text = [Enum].GetName(GetType(System.Windows.Forms.Keys), volMuteKey And Not KeysMods.Ctrl_Shift_Alt)
 
     End Sub
 
